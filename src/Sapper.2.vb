@@ -652,7 +652,7 @@ Partial Public Class Sapper
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "Sapper"
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Sapper"
         Me.Panel4.ResumeLayout(False)
         Me.Panel5.ResumeLayout(False)

@@ -28,13 +28,14 @@ Partial Public Class Sapper
 
         'Этот вызов является обязательным для конструктора форм Windows Form Designer.
         InitializeComponent()
+        Me.AutoScale = False
 
         'Добавьте все инициализирующие действия после вызова InitializeComponent().
         ImageList = New ImageList
         ' Created before Load because Load sets Sound.LayersEnabled and the level handlers it
         ' calls play sounds.
-        Sound = New DXSound(Me, True, Application.StartupPath + "\Sounds")
-        PF = New PrivateFonts(Application.StartupPath + "\Fonts")
+        Sound = New DXSound(Me, True, Application.StartupPath + "/Sounds")
+        PF = New PrivateFonts(Application.StartupPath + "/Fonts")
         'Аниманционные циклы
         PauseAnimation.AnimationTimer = New Timer()
     End Sub
@@ -60,8 +61,9 @@ Partial Public Class Sapper
         Get
             Dim cp As New CreateParams
             ' A new CreateParams replaces the base one, so the window is created with exactly
-            ' this style and none of the base class settings.
+            ' this style and caption and none of the base class settings.
             cp.Style = &H20A0000
+            cp.Caption = Me.Text
             Return cp
         End Get
     End Property
@@ -147,7 +149,7 @@ Partial Public Class Sapper
                 NumericUpDown2.Value = "300"
         End Select
 
-        Dim path As String = Application.StartupPath + "\Images\"
+        Dim path As String = Application.StartupPath + "/Images/"
 
         Try
             Panel4.BackgroundImage = Image.FromFile(path & "MenuTexture.jpg")
@@ -196,7 +198,7 @@ Partial Public Class Sapper
         Dim i As Integer
         Try
             For i = 1 To 6
-                ImageList.Images.Add(Image.FromFile(Application.StartupPath + "\Images\" & i.ToString + ".ico"))
+                ImageList.Images.Add(Image.FromFile(Application.StartupPath + "/Images/" & i.ToString + ".ico"))
             Next
         Catch g As IO.IOException
             MsgBox(Lang.IconNotLoad, MsgBoxStyle.Critical)

@@ -1,10 +1,10 @@
 Imports System.Drawing.Drawing2D
 Imports System.Text
 Imports System.IO
-Imports sydarioLibrary
-Imports sydarioLibrary.Windows.Forms
-Imports sydarioLibrary.HelperClasses
-Imports sydarioLibrary.Dialogs
+Imports mmvLibrary
+Imports mmvLibrary.Windows.Forms
+Imports mmvLibrary.HelperClasses
+Imports mmvLibrary.Dialogs
 
 
 Partial Public Class Sapper
@@ -17,7 +17,7 @@ Partial Public Class Sapper
 
         'load languages file list
         With Res
-            .DirPath = Application.StartupPath + "\Language"
+            .DirPath = Application.StartupPath + "/Language"
             .ExtensionFile = ".txt"
             .Seargh()
         End With
@@ -434,7 +434,7 @@ Partial Public Class Sapper
 
         Dim CountItemInTableRecords As Integer = ListView1.Items.Count
 
-        Dim file As String = Application.StartupPath & "\TableRecords.dat"
+        Dim file As String = Application.StartupPath & "/TableRecords.dat"
         marker = New FileInfo(file)
 
         ' OpenOrCreate does not truncate, so without this delete a table shorter than the previous
