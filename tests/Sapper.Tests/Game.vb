@@ -1,0 +1,58 @@
+' Starts the real form in the test's output folder and plays it as a player does.
+Public Module Game
+    Public ReadOnly ConfigFile As String = Path.Combine(Application.StartupPath, "Sapper_ConfigFile.xml")
+    Public ReadOnly RecordsFile As String = Path.Combine(Application.StartupPath, "TableRecords.dat")
+    Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    ' A first start: no options kept and an empty records table, unless kept is True.
+    Public Function Start(Optional ByVal kept As Boolean = False) As Sapper.Sapper
+        If Not kept Then
+            File.Delete(ConfigFile)
+            File.WriteAllBytes(RecordsFile, {0})
+        End If
+        Dim form As New Sapper.Sapper
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    Public Function Ctl(Of T As Control)(ByVal form As Form, ByVal name As String) As T
+        Return DirectCast(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    Public Function Field(ByVal form As Sapper.Sapper, ByVal name As String) As Object
+        Return GetType(Sapper.Sapper).GetField(name, Hidden).GetValue(form)
+    End Function
+
+    Public Sub SetField(ByVal form As Sapper.Sapper, ByVal name As String, ByVal value As Object)
+        GetType(Sapper.Sapper).GetField(name, Hidden).SetValue(form, value)
+    End Sub
+
+    Public Function Run(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(name, Hidden).Invoke(target, args)
+    End Function
+
+    ' Mine matrix and display matrix, indexed (column, row).
+    Public Function Mines(ByVal form As Sapper.Sapper) As Byte(,)
+        Return DirectCast(Field(form, "mMatrix"), Byte(,))
+    End Function
+
+    Public Function Shown(ByVal form As Sapper.Sapper) As Byte(,)
+        Return DirectCast(Field(form, "gMatrix"), Byte(,))
+    End Function
+
+    ' Places the pointer over a cell and releases a mouse button on the form.
+    Public Sub ClickCell(ByVal form As Sapper.Sapper, ByVal x As Integer, ByVal y As Integer, Optional ByVal button As MouseButtons = MouseButtons.Left)
+        Cursor.Position = New Point(form.Left + 40 + x * 17 + 8, form.Top + 63 + y * 17 + 8)
+        Run(form, "OnMouseUp", New MouseEventArgs(button, 1, 40 + x * 17 + 8, 63 + y * 17 + 8, 0))
+    End Sub
+
+    ' The first click only dismisses the splash.
+    Public Sub DismissSplash(ByVal form As Sapper.Sapper)
+        ClickCell(form, 0, 0)
+    End Sub
+
+    Public Sub Press(ByVal control As Control, Optional ByVal name As String = "OnMouseDown")
+        Run(control, name, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+    End Sub
+End Module
