@@ -532,8 +532,8 @@ Partial Public Class Sapper
             Label6.ForeColor = DirectCast(Properties1.Items(14).Value, Color)
             Randomize()
             ' Picks the placement index c whose mine becomes the timed one (code 11). With 20
-            ' mines and Rnd() = 0.5 this gives 0.5 * 20 - 1 = 9.
-            MineNumber = Rnd() * CType(NumericUpDown1.Value, Integer) - 1
+            ' mines and Rnd() = 0.5 this gives Int(0.5 * 20) = 10; it stays within 0 to 19.
+            MineNumber = Int(Rnd() * CType(NumericUpDown1.Value, Integer))
         Else
             Label6.Text = "000.0"
             Label6.ForeColor = Color.Gray

@@ -344,10 +344,11 @@ Partial Public Class Sapper
                 Next j
 
                 If CheckCount(CountFlags - 1, SavePosXMine(l), SavePosYMine(l)) Then
-                    ' MinesFound is compared before it is incremented for this mine, so the clip
-                    ' timer is reloaded only when this sweep goes beyond the number found in an
-                    ' earlier click. Example: with 3 stored, the fifth mine found sees MinesFound
-                    ' = 4 and resets the timer.
+                    ' MinesFound counts this mine before the comparison, so the clip timer is
+                    ' reloaded whenever this sweep goes beyond the number found in an earlier
+                    ' click, the first mine found included. Example: with 3 stored, the fourth
+                    ' mine found sees MinesFound = 4 and resets the timer.
+                    MinesFound += 1
                     If SaveMineSeargh < MinesFound Then
 
                         SaveMineSeargh = CByte(MinesFound)
@@ -356,7 +357,6 @@ Partial Public Class Sapper
                     End If
                     'и проверяем, если мина и флаг, то увеличиваем счётчик флагов
                     If mMatrix(SavePosXMine(l), SavePosYMine(l)) > 9 AndAlso gMatrix(SavePosXMine(l), SavePosYMine(l)) = 13 Then MinesFlagged += 1
-                    MinesFound += 1
 
                     If NG.MineWithTimerEnabled AndAlso SavePosXMine(l) = SavePosXMineWithTimer AndAlso SavePosYMine(l) = SavePosYMineWithTimer Then
                         NG.MineWithTimerEnabled = False

@@ -265,7 +265,7 @@ Partial Public Class Sapper
                     End With
                     PauseAnimation.Graphics.SetClip(GPath, CombineMode.Intersect)
                 End If
-            Case 4 : ToolTip1.Active = e.SelectedItem.Value
+            Case 3 : ToolTip1.Active = e.SelectedItem.Value
             Case 7 : ListView1.BackColor = e.SelectedItem.Value
             Case 9, 10, 11
                 'After transition from natural to an unnatural color (brightness) ListViewItem will be unavailable

@@ -93,10 +93,11 @@ Partial Public Class Sapper
             HS.RefPosInTable = arrRefPosInTable
         End If
         ' This applies only when the current level is code 0, the level named by Button5. Label5
-        ' must hold text that CDate can parse.
+        ' must hold text that CDate can parse. A time of 00:00:00 (a fresh game at start) is no
+        ' record, and an empty slot takes any time.
         If Button5.Text = GetNameByHardLevelCode(NG.HardLevel) Then
             Tmp = CDate(Label5.Text)
-            If Tmp <= CDate(HS.Time(3)) Then
+            If Tmp <> Nothing AndAlso (HS.Time(3) = Nothing OrElse Tmp <= CDate(HS.Time(3))) Then
                 HS.Time(3) = Tmp
             End If
         End If

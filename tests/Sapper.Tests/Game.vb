@@ -56,3 +56,49 @@ Public Module Game
         Run(control, name, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
     End Sub
 End Module
+
+Public Module Board
+    ' The first cell, in reading order, whose mine code and display code pass the test.
+    Public Function Find(ByVal form As Sapper.Sapper, ByVal test As Func(Of Byte, Byte, Boolean)) As Point
+        Dim m = Mines(form), g = Shown(form)
+        For y = 0 To 20
+            For x = 0 To 16
+                If test(m(x, y), g(x, y)) Then Return New Point(x, y)
+            Next
+        Next
+        Return New Point(-1, -1)
+    End Function
+
+    ' Left-clicks every closed cell without a mine.
+    Public Sub OpenSafeCells(ByVal form As Sapper.Sapper)
+        Dim m = Mines(form), g = Shown(form)
+        For y = 0 To 20
+            For x = 0 To 16
+                If m(x, y) < 10 AndAlso g(x, y) = 12 AndAlso Not CBool(Field(form, "GameBlocked")) Then ClickCell(form, x, y)
+            Next
+        Next
+    End Sub
+
+    ' The mines in the order the game placed them.
+    Public Function MineCells(ByVal form As Sapper.Sapper) As List(Of Point)
+        Dim xs = DirectCast(Field(form, "SavePosXMine"), Byte()), ys = DirectCast(Field(form, "SavePosYMine"), Byte())
+        Return Enumerable.Range(0, xs.Length).Select(Function(i) New Point(xs(i), ys(i))).ToList()
+    End Function
+
+    ' True when every neighbour of the cell is a mine or opened.
+    Public Function Surrounded(ByVal form As Sapper.Sapper, ByVal cell As Point) As Boolean
+        Dim m = Mines(form), g = Shown(form)
+        For x = Math.Max(0, cell.X - 1) To Math.Min(16, cell.X + 1)
+            For y = Math.Max(0, cell.Y - 1) To Math.Min(20, cell.Y + 1)
+                If m(x, y) < 10 AndAlso g(x, y) >= 10 Then Return False
+            Next
+        Next
+        Return True
+    End Function
+
+    Public Sub Tick(ByVal form As Sapper.Sapper, ByVal count As Integer)
+        For i = 1 To count
+            Run(form, "Timer1_Tick", form, EventArgs.Empty)
+        Next
+    End Sub
+End Module
