@@ -1,0 +1,130 @@
+Imports mmvLibrary.Windows.Forms
+
+Public Class RoundTests
+    <Fact>
+    Public Sub LevelsSetMinesLockFieldsAndFrameTheChoice()
+        Dim form = Start()
+        Dim mines = Ctl(Of NumericUpDown)(form, "NumericUpDown1"), timed = Ctl(Of NumericUpDown)(form, "NumericUpDown2")
+        Press(Ctl(Of Control)(form, "Button4"))
+        Assert.Equal("40", mines.Value)
+        Assert.False(mines.Enabled)
+        Assert.True(Ctl(Of Button)(form, "Button4").Border.ForceShowBorderByFocus)
+        Assert.False(Ctl(Of Button)(form, "Button2").Border.ForceShowBorderByFocus)
+        Press(Ctl(Of Control)(form, "Button6"), "OnClick")
+        Assert.Equal("040 \ 040", Ctl(Of Label)(form, "Label4").Text)
+        Assert.Equal(40, MineCells(form).Count)
+
+        Press(Ctl(Of Control)(form, "Button5"))
+        Assert.True(mines.Enabled)
+        Assert.False(timed.Enabled)
+        Run(Ctl(Of CheckBox)(form, "CheckBox1"), "OnClick", EventArgs.Empty)
+        Assert.True(timed.Enabled)
+        Assert.True(Ctl(Of Button)(form, "Button5").Border.ForceShowBorderByFocus)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TimedMineCountsDownExplodesOrTurnsGreenWhenFound()
+        Dim form = Start()
+        Run(Ctl(Of CheckBox)(form, "CheckBox1"), "OnClick", EventArgs.Empty)
+        Press(Ctl(Of Control)(form, "Button6"), "OnClick")
+        Dim label6 = Ctl(Of Label)(form, "Label6")
+        Assert.Equal("100.9", label6.Text)
+        Tick(form, 9)
+        Assert.Equal("00:00:01", Ctl(Of Label)(form, "Label5").Text)
+        Tick(form, 1)
+        Assert.Equal("099.9", label6.Text)
+        Tick(form, 9 * 100)
+        Dim timer = New Point(CInt(Field(form, "SavePosXMineWithTimer")), CInt(Field(form, "SavePosYMineWithTimer")))
+        Assert.Equal(11, Mines(form)(timer.X, timer.Y))
+        Assert.True(CBool(Field(form, "GameOver")))
+        Assert.Equal(timer.X, CInt(Field(form, "SavePosX")))
+        Assert.Equal(Color.LightPink, label6.BackColor)
+        form.Close()
+
+        form = Start()
+        Run(Ctl(Of CheckBox)(form, "CheckBox1"), "OnClick", EventArgs.Empty)
+        Press(Ctl(Of Control)(form, "Button6"), "OnClick")
+        DismissSplash(form)
+        timer = New Point(CInt(Field(form, "SavePosXMineWithTimer")), CInt(Field(form, "SavePosYMineWithTimer")))
+        Dim mm = Mines(form)
+        For x = Math.Max(0, timer.X - 1) To Math.Min(16, timer.X + 1)
+            For y = Math.Max(0, timer.Y - 1) To Math.Min(20, timer.Y + 1)
+                If mm(x, y) < 10 Then ClickCell(form, x, y)
+            Next
+        Next
+        Assert.Equal(Color.LightGreen, Ctl(Of Label)(form, "Label6").BackColor)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClipTimerReloadsOnAFlagAndEndsTheGameAtZero()
+        Dim form = Start()
+        Dim clip = Ctl(Of CheckBox)(form, "CheckBox2")
+        Run(clip, "OnClick", EventArgs.Empty)
+        Assert.False(clip.Checked)
+        Press(Ctl(Of Control)(form, "Button3"))
+        Run(clip, "OnClick", EventArgs.Empty)
+        Press(Ctl(Of Control)(form, "Button6"), "OnClick")
+        Dim label7 = Ctl(Of Label)(form, "Label7")
+        Assert.Equal("100.9", label7.Text)
+        DismissSplash(form)
+        Dim mine = MineCells(form)(0)
+        Tick(form, 9 * 5 + 1)
+        Assert.Equal("095.9", label7.Text)
+        ClickCell(form, mine.X, mine.Y, MouseButtons.Right)
+        Tick(form, 1)
+        Assert.StartsWith("100.", label7.Text)
+        Tick(form, 9 * 101)
+        Assert.True(CBool(Field(form, "GameOver")))
+        Assert.Equal(Color.LightPink, label7.BackColor)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StatusLabelPausesResumesAndStartsNewGames()
+        Dim form = Start()
+        Dim label5 = Ctl(Of Label)(form, "Label5")
+        Dim before = Mines(form)
+        Run(label5, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+        Assert.NotSame(before, Mines(form))
+        DismissSplash(form)
+        ClickCell(form, Find(form, Function(m, g) m < 10).X, Find(form, Function(m, g) m < 10).Y)
+        Run(label5, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+        Assert.True(CBool(Field(form, "GamePause")))
+        Dim timer1 = DirectCast(GetType(Sapper.Sapper).GetProperty("Timer1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Timer)
+        Assert.False(timer1.Enabled)
+        Dim paused = Mines(form)
+        Run(label5, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+        Assert.False(CBool(Field(form, "GamePause")))
+        Assert.True(timer1.Enabled)
+        Assert.Same(paused, Mines(form))
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TabsOpenPanelsPauseTheGameAndTheCloseButtonShutsThem()
+        Dim form = Start()
+        DismissSplash(form)
+        ClickCell(form, Find(form, Function(m, g) m < 10).X, Find(form, Function(m, g) m < 10).Y)
+        Dim tabs = {"ImageButton1", "ImageButton2", "ImageButton3"}.Select(Function(n) Ctl(Of ImageButton)(form, n)).ToArray()
+        Dim panels = {"Panel4", "Panel5", "Panel6"}.Select(Function(n) Ctl(Of Panel)(form, n)).ToArray()
+        For i = 0 To 2
+            Press(tabs(i))
+            Assert.Equal({i = 0, i = 1, i = 2}, panels.Select(Function(p) p.Visible).ToArray())
+            Assert.Equal({i = 0, i = 1, i = 2}, tabs.Select(Function(t) t.ByForcePushButton).ToArray())
+            Assert.Same(panels(i), Ctl(Of Control)(form, "ImageButton7").Parent)
+            Assert.False(Ctl(Of Label)(form, "Label4").Visible)
+        Next
+        Assert.True(CBool(Field(form, "GamePause")))
+        Press(Ctl(Of Control)(form, "ImageButton7"), "OnMouseUp")
+        Assert.False(panels.Any(Function(p) p.Visible))
+        Assert.True(Ctl(Of Label)(form, "Label7").Visible)
+
+        Press(tabs(0))
+        Press(Ctl(Of Control)(form, "Button6"), "OnClick")
+        Assert.False(panels(0).Visible)
+        Assert.Equal(12, Shown(form)(0, 0))
+        form.Close()
+    End Sub
+End Class
