@@ -4,16 +4,36 @@ Public Module Game
     Public ReadOnly RecordsFile As String = Path.Combine(Application.StartupPath, "TableRecords.dat")
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    ' A first start: no options kept and an empty records table, unless kept is True.
-    Public Function Start(Optional ByVal kept As Boolean = False) As Sapper.Sapper
+    ' A first start: no options kept and the given (else an empty) records table, unless kept.
+    Public Function Start(Optional ByVal kept As Boolean = False, Optional ByVal records As Byte() = Nothing) As Sapper.Sapper
         If Not kept Then
             File.Delete(ConfigFile)
-            File.WriteAllBytes(RecordsFile, {0})
+            File.WriteAllBytes(RecordsFile, If(records, {CByte(0)}))
         End If
         Dim form As New Sapper.Sapper
         form.Show()
         Application.DoEvents()
         Return form
+    End Function
+
+    ' Runs the action and gives the message box it shows this answer; returns the box's text.
+    Public Function Answer(ByVal result As DialogResult, ByVal action As Action) As String
+        Dim text As String = Nothing
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each box As Form In Application.OpenForms
+                                       If box.GetType().Name = "MessageBoxForm" Then
+                                           text = String.Join("|", box.GetType().GetFields(Hidden).Select(Function(f) TryCast(f.GetValue(box), String)))
+                                           timer.Stop()
+                                           box.DialogResult = result
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        action()
+        timer.Dispose()
+        Return text
     End Function
 
     Public Function Ctl(Of T As Control)(ByVal form As Form, ByVal name As String) As T
