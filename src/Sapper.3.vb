@@ -61,9 +61,11 @@ Partial Public Class Sapper
         Get
             Dim cp As New CreateParams
             ' A new CreateParams replaces the base one, so the window is created with exactly
-            ' this style and caption and none of the base class settings.
+            ' this style, caption and position and none of the base class settings. Mono reads
+            ' them again after Load, so the position restored there must be carried here.
             cp.Style = &H20A0000
             cp.Caption = Me.Text
+            cp.X = Me.Left : cp.Y = Me.Top
             Return cp
         End Get
     End Property
