@@ -28,7 +28,6 @@ Namespace mmvLibrary.HelperClasses
                 Sections.Clear()
                 Current = Nothing
                 For Each line As String In File.ReadAllLines(Path.Combine(DirPath, value & ExtensionFile), System.Text.Encoding.UTF8)
-                    line = line.Trim()
                     If line.StartsWith("[") AndAlso line.EndsWith("]") Then
                         Current = New Dictionary(Of String, String)
                         Sections(line.Substring(1, line.Length - 2)) = Current

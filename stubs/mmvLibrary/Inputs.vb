@@ -60,14 +60,17 @@ Namespace mmvLibrary.Windows.Forms
         Inherits UserControl
 
         Private ReadOnly Box As New TextBox
-        Private ReadOnly UpButton As New System.Windows.Forms.Button With {.Text = "+", .Dock = DockStyle.Right, .Width = 14, .TabStop = False}
-        Private ReadOnly DownButton As New System.Windows.Forms.Button With {.Text = "-", .Dock = DockStyle.Right, .Width = 14, .TabStop = False}
+        Private ReadOnly Steps As New Panel With {.Dock = DockStyle.Right, .Width = 12}
+        Private ReadOnly UpButton As New System.Windows.Forms.Button With {.Dock = DockStyle.Top, .TabStop = False}
+        Private ReadOnly DownButton As New System.Windows.Forms.Button With {.Dock = DockStyle.Fill, .TabStop = False}
 
         Public Sub New()
             Box.Dock = DockStyle.Fill
+            Steps.Controls.Add(DownButton)
+            Steps.Controls.Add(UpButton)
             Controls.Add(Box)
-            Controls.Add(DownButton)
-            Controls.Add(UpButton)
+            Controls.Add(Steps)
+            AddHandler Steps.Resize, Sub() UpButton.Height = Steps.Height \ 2
             AddHandler UpButton.Click, Sub() Stepped(1)
             AddHandler DownButton.Click, Sub() Stepped(-1)
             AddHandler Box.KeyDown, AddressOf Box_KeyDown

@@ -127,7 +127,7 @@ Namespace mmvLibrary.Windows.Forms
             Dim editorWidth As Integer = Math.Max(RowHeight, Width - mSplitterPos - SystemInformation.VerticalScrollBarWidth)
             For i As Integer = 0 To Items.Count - 1
                 Dim top As Integer = i * RowHeight + AutoScrollPosition.Y
-                Controls.Add(New Label With {.Text = Items(i).Text, .Bounds = New Rectangle(0, top, mSplitterPos, RowHeight), .TextAlign = ContentAlignment.MiddleLeft})
+                Controls.Add(New Label With {.Text = Items(i).Text, .Bounds = New Rectangle(0, top, mSplitterPos, RowHeight), .TextAlign = ContentAlignment.MiddleLeft, .AutoEllipsis = True})
                 Dim editor As Control = CreateEditor(Items(i))
                 editor.Tag = i
                 editor.Bounds = New Rectangle(mSplitterPos, top, editorWidth, RowHeight)
