@@ -50,6 +50,18 @@ Public Class RecordsTests
     End Sub
 
     <Fact>
+    Public Sub FullTableDropsItsLastRowForABetterTime()
+        Dim full = Enumerable.Range(1, 22).Select(Function(i) New Object() {"P" & i, "00:01:" & Format(i, "00"), 1, 0, -1}).ToArray()
+        Dim form = Start(records:=RecordsData(TimeSpan.Zero, full))
+        DismissSplash(form)
+        OpenSafeCells(form)
+        Assert.Equal(22, Rows(form).Length)
+        Assert.StartsWith("Player,00:00:00", Rows(form)(0))
+        Assert.StartsWith("P21,", Rows(form)(21))
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub CustomWinsKeepTheirBestTimeAcrossStartsAndEnterNoRow()
         Dim form = Start(records:=RecordsData(New TimeSpan(0, 5, 0), {"Bob", "00:00:03", 1, 0, -1}))
         Press(Ctl(Of Control)(form, "Button5"))

@@ -99,6 +99,10 @@ Public Class RoundTests
         Assert.False(CBool(Field(form, "GamePause")))
         Assert.True(timer1.Enabled)
         Assert.Same(paused, Mines(form))
+        Run(form, "OnDeactivate", EventArgs.Empty)
+        Assert.True(CBool(Field(form, "GamePause")))
+        Dim animation = Field(form, "PauseAnimation")
+        Assert.True(DirectCast(animation.GetType().GetField("AnimationTimer").GetValue(animation), Timer).Enabled)
         form.Close()
     End Sub
 
