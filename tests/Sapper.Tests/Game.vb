@@ -36,6 +36,14 @@ Public Module Game
         Return text
     End Function
 
+    ' Closes the form as the player does, and stops its pause animation, which the form leaves
+    ' running on a timer of its own after it is closed.
+    Public Sub Finish(ByVal form As Sapper.Sapper)
+        form.Close()
+        Dim animation = Field(form, "PauseAnimation")
+        DirectCast(animation.GetType().GetField("AnimationTimer").GetValue(animation), Timer).Enabled = False
+    End Sub
+
     Public Function Ctl(Of T As Control)(ByVal form As Form, ByVal name As String) As T
         Return DirectCast(form.Controls.Find(name, True)(0), T)
     End Function

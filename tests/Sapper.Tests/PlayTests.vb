@@ -35,7 +35,7 @@ Public Class PlayTests
         Assert.Equal(Mines(form)(mine.X, mine.Y), Shown(form)(mine.X, mine.Y))
         ClickCell(form, safe.X, safe.Y, MouseButtons.Right)
         Assert.Equal(15, Shown(form)(safe.X, safe.Y))
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -46,7 +46,7 @@ Public Class PlayTests
         Assert.True(CBool(Field(form, "GameBlocked")))
         Assert.False(CBool(Field(form, "GameOver")))
         Assert.Equal(Color.LightGreen, Ctl(Of Label)(form, "Label4").BackColor)
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -62,7 +62,7 @@ Public Class PlayTests
         DismissSplash(form)
         OpenSafeCells(form)
         Assert.Equal(Color.LightGreen, Ctl(Of Label)(form, "Label4").BackColor)
-        form.Close()
+        Finish(form)
 
         form = Start()
         Press(Ctl(Of Control)(form, "Button8"))
@@ -79,7 +79,7 @@ Public Class PlayTests
         Dim found = MineCells(form).Where(Function(p) Surrounded(form, p)).Count()
         Assert.True(found > 0)
         Assert.Equal(Format(20 - found, "000") & " \ 020", Ctl(Of Label)(form, "Label4").Text)
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -91,7 +91,7 @@ Public Class PlayTests
         Dim first = Find(form, Function(m, g) m > 9)
         ClickCell(form, first.X, first.Y)
         Assert.True(CBool(Field(form, "GameOver")))
-        form.Close()
+        Finish(form)
 
         form = Start()
         Press(Ctl(Of Control)(form, "Button9"))
@@ -106,6 +106,6 @@ Public Class PlayTests
         Next
         Assert.False(CBool(Field(form, "GameOver")))
         Assert.Equal(Color.LightGreen, Ctl(Of Label)(form, "Label4").BackColor)
-        form.Close()
+        Finish(form)
     End Sub
 End Class

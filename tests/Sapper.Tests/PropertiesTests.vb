@@ -36,10 +36,10 @@ Public Class PropertiesTests
         Editor(Of System.Windows.Forms.NumericUpDown)(form, 23).Value = 30
         Editor(Of ComboBox)(form, 24).SelectedIndex = 1
         CheckSettings(form)
-        form.Close()
+        Finish(form)
         form = Start(kept:=True)
         CheckSettings(form)
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -50,12 +50,12 @@ Public Class PropertiesTests
         Assert.True(CBool(Field(form, "GamePause")))
         Editor(Of ComboBox)(form, 0).SelectedIndex = 1
         Assert.Equal("ПАУЗА", Field(form, "Lang").GetType().GetField("Pause").GetValue(Field(form, "Lang")))
-        form.Close()
+        Finish(form)
 
         form = Start(records:={1, 2, 0, 0, 0, 65, 0, 0, 0, 9, 1, 0, 255, 255, 255, 255, 0, 0, 0, 0})
         Editor(Of Label)(form, 9).BackColor = Color.Yellow
         Assert.Equal(Color.Yellow, Ctl(Of ListView)(form, "ListView1").Items(0).BackColor)
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -68,7 +68,7 @@ Public Class PropertiesTests
         Assert.Equal(13, Shown(form)(cell.X, cell.Y))
         ClickCell(form, cell.X, cell.Y, MouseButtons.Right)
         Assert.Equal(12, Shown(form)(cell.X, cell.Y))
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -80,7 +80,7 @@ Public Class PropertiesTests
         Run(Ctl(Of CheckBox)(form, "CheckBox2"), "OnClick", EventArgs.Empty)
         form.Location = New Point(50, 40)
         Ctl(Of Properties)(form, "Properties1").SplitterPos = 200
-        form.Close()
+        Finish(form)
         form = Start(kept:=True)
         Assert.False(Ctl(Of Button)(form, "Button4").DefaultValue)
         Assert.True(Ctl(Of Button)(form, "Button4").Border.ForceShowBorderByFocus)
@@ -93,10 +93,10 @@ Public Class PropertiesTests
 
         Press(Ctl(Of Control)(form, "Button5"))
         Ctl(Of NumericUpDown)(form, "NumericUpDown1").Value = "50"
-        form.Close()
+        Finish(form)
         form = Start(kept:=True)
         Assert.Equal("10", Ctl(Of NumericUpDown)(form, "NumericUpDown1").Value)
         Assert.Equal("300", Ctl(Of NumericUpDown)(form, "NumericUpDown2").Value)
-        form.Close()
+        Finish(form)
     End Sub
 End Class

@@ -40,13 +40,13 @@ Public Class RecordsTests
         Assert.True(list.LabelEdit)
         Run(list, "OnAfterLabelEdit", New LabelEditEventArgs(1, New String("n"c, 300)))
         Assert.Equal(254, list.Items(1).Text.Length)
-        form.Close()
+        Finish(form)
 
         form = Start(kept:=True)
         Assert.Equal(New String("n"c, 254) & ",00:00:00,Beginner,Classic: counter of flags,---.-", Rows(form)(1))
         Assert.Equal(Color.FromArgb(192, 255, 192), Ctl(Of ListView)(form, "ListView1").Items(1).BackColor)
         Assert.Equal({"00:00:00#2", "00:00:05#1", "00:00:00#0", "00:00:00"}, BestTimes(form))
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -58,14 +58,14 @@ Public Class RecordsTests
         Assert.Equal(22, Rows(form).Length)
         Assert.StartsWith("Player,00:00:00", Rows(form)(0))
         Assert.StartsWith("P21,", Rows(form)(21))
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
     Public Sub CustomWinsKeepTheirBestTimeAcrossStartsAndEnterNoRow()
         Dim form = Start(records:=RecordsData(New TimeSpan(0, 5, 0), {"Bob", "00:00:03", 1, 0, -1}))
         Press(Ctl(Of Control)(form, "Button5"))
-        form.Close()
+        Finish(form)
         form = Start(kept:=True)
         Assert.Equal("00:05:00", BestTimes(form)(3))
         DismissSplash(form)
@@ -73,7 +73,7 @@ Public Class RecordsTests
         OpenSafeCells(form)
         Assert.Equal("00:00:02", BestTimes(form)(3))
         Assert.Single(Rows(form))
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -82,7 +82,7 @@ Public Class RecordsTests
         Dim message = Answer(DialogResult.OK, Sub() form = Start(records:={3, 9}))
         Assert.Contains("The records table could not be loaded.", message)
         Assert.Equal("020 \ 020", Ctl(Of Label)(form, "Label4").Text)
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -96,6 +96,6 @@ Public Class RecordsTests
         Assert.Empty(Rows(form))
         Assert.False(File.Exists(RecordsFile))
         Assert.False(clear.Enabled)
-        form.Close()
+        Finish(form)
     End Sub
 End Class

@@ -20,7 +20,7 @@ Public Class RoundTests
         Run(Ctl(Of CheckBox)(form, "CheckBox1"), "OnClick", EventArgs.Empty)
         Assert.True(timed.Enabled)
         Assert.True(Ctl(Of Button)(form, "Button5").Border.ForceShowBorderByFocus)
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -40,7 +40,7 @@ Public Class RoundTests
         Assert.True(CBool(Field(form, "GameOver")))
         Assert.Equal(timer.X, CInt(Field(form, "SavePosX")))
         Assert.Equal(Color.LightPink, label6.BackColor)
-        form.Close()
+        Finish(form)
 
         form = Start()
         Run(Ctl(Of CheckBox)(form, "CheckBox1"), "OnClick", EventArgs.Empty)
@@ -54,7 +54,7 @@ Public Class RoundTests
             Next
         Next
         Assert.Equal(Color.LightGreen, Ctl(Of Label)(form, "Label6").BackColor)
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -72,13 +72,23 @@ Public Class RoundTests
         Dim mine = MineCells(form)(0)
         Tick(form, 9 * 5 + 1)
         Assert.Equal("095.9", label7.Text)
+        Dim mm = Mines(form)
+        For x = Math.Max(0, mine.X - 1) To Math.Min(16, mine.X + 1)
+            For y = Math.Max(0, mine.Y - 1) To Math.Min(20, mine.Y + 1)
+                If mm(x, y) < 10 Then ClickCell(form, x, y)
+            Next
+        Next
+        Tick(form, 1)
+        Assert.StartsWith("100.", label7.Text)
+        Tick(form, 9 * 5)
+        Assert.StartsWith("095.", label7.Text)
         ClickCell(form, mine.X, mine.Y, MouseButtons.Right)
         Tick(form, 1)
         Assert.StartsWith("100.", label7.Text)
         Tick(form, 9 * 101)
         Assert.True(CBool(Field(form, "GameOver")))
         Assert.Equal(Color.LightPink, label7.BackColor)
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -103,7 +113,7 @@ Public Class RoundTests
         Assert.True(CBool(Field(form, "GamePause")))
         Dim animation = Field(form, "PauseAnimation")
         Assert.True(DirectCast(animation.GetType().GetField("AnimationTimer").GetValue(animation), Timer).Enabled)
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -129,6 +139,6 @@ Public Class RoundTests
         Press(Ctl(Of Control)(form, "Button6"), "OnClick")
         Assert.False(panels(0).Visible)
         Assert.Equal(12, Shown(form)(0, 0))
-        form.Close()
+        Finish(form)
     End Sub
 End Class

@@ -10,6 +10,6 @@ Public Class StartTests
             If cell > 9 Then count += 1
         Next
         Assert.Equal(20, count)
-        form.Close()
+        Finish(form)
     End Sub
 End Class

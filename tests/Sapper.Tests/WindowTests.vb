@@ -14,7 +14,7 @@ Public Class WindowTests
         Assert.Contains("author@mail.example", texts)
         about.Controls.OfType(Of System.Windows.Forms.Button)().Single().PerformClick()
         Assert.Empty(Application.OpenForms.OfType(Of About)())
-        form.Close()
+        Finish(form)
     End Sub
 
     <Fact>
@@ -44,6 +44,6 @@ Public Class WindowTests
             Run(form, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, grab.X + 50, grab.Y + 30, 0))
         Next
         Assert.Equal(New Point(150, 130), form.Location)
-        form.Close()
+        Finish(form)
     End Sub
 End Class
