@@ -82,21 +82,44 @@ Namespace mmvLibrary.Windows.Forms
         End Sub
     End Class
 
-    Public Class Button
+    ' What Button, ImageButton and CheckBox share: the frame, the pointer's presence and repainting
+    ' on a new text.
+    Public MustInherit Class FramedControl
         Inherits UserControl
 
-        Public Event CustomStyle(ByVal sender As Object, ByVal e As ButtonCusomStyle)
+        Protected Hover As Boolean
 
-        Private mDefaultValue As Boolean = True
-        Private Hover As Boolean
-
-        Public Sub New()
+        Protected Sub New()
             DoubleBuffered = True
             Border = New Border(Me)
         End Sub
 
         Public Shadows Property DockPadding As DockStyle
         Public ReadOnly Property Border As Border
+
+        Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
+            Hover = True : Invalidate()
+            MyBase.OnMouseEnter(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+            Hover = False : Invalidate()
+            MyBase.OnMouseLeave(e)
+        End Sub
+
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            Invalidate()
+            MyBase.OnTextChanged(e)
+        End Sub
+    End Class
+
+    Public Class Button
+        Inherits FramedControl
+
+        Public Event CustomStyle(ByVal sender As Object, ByVal e As ButtonCusomStyle)
+
+        Private mDefaultValue As Boolean = True
+
         Public Property ColorOnMode As Color = Color.Blue
         Public Property ColorOffMode As Color = Color.Gray
         Public Property Style As ButtonDrawStyle = ButtonDrawStyle.Line
@@ -116,21 +139,6 @@ Namespace mmvLibrary.Windows.Forms
         Public Function GetValue() As Boolean
             Return mDefaultValue
         End Function
-
-        Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
-            Hover = True : Invalidate()
-            MyBase.OnMouseEnter(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
-            Hover = False : Invalidate()
-            MyBase.OnMouseLeave(e)
-        End Sub
-
-        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-            Invalidate()
-            MyBase.OnTextChanged(e)
-        End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim textColor As Color = ForeColor
@@ -159,19 +167,11 @@ Namespace mmvLibrary.Windows.Forms
     End Class
 
     Public Class ImageButton
-        Inherits UserControl
+        Inherits FramedControl
 
         Private mForcePush As Boolean
         Private Pressed As Boolean
-        Private Hover As Boolean
 
-        Public Sub New()
-            DoubleBuffered = True
-            Border = New Border(Me)
-        End Sub
-
-        Public Shadows Property DockPadding As DockStyle
-        Public ReadOnly Property Border As Border
         Public Property NormalBackColor As Color = SystemColors.Control
         Public Property MouseEnterBackColor As Color = SystemColors.ControlLight
         Public Property PushBackColor As Color = SystemColors.ControlDark
@@ -203,16 +203,6 @@ Namespace mmvLibrary.Windows.Forms
             End Set
         End Property
 
-        Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
-            Hover = True : Invalidate()
-            MyBase.OnMouseEnter(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
-            Hover = False : Invalidate()
-            MyBase.OnMouseLeave(e)
-        End Sub
-
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             Pressed = True : Invalidate()
             MyBase.OnMouseDown(e)
@@ -221,11 +211,6 @@ Namespace mmvLibrary.Windows.Forms
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
             Pressed = False : Invalidate()
             MyBase.OnMouseUp(e)
-        End Sub
-
-        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-            Invalidate()
-            MyBase.OnTextChanged(e)
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)

@@ -3,19 +3,11 @@
 Namespace mmvLibrary.Windows.Forms
 
     Public Class CheckBox
-        Inherits UserControl
+        Inherits FramedControl
 
         Public Event CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         Private mChecked As Boolean
-
-        Public Sub New()
-            DoubleBuffered = True
-            Border = New Border(Me)
-        End Sub
-
-        Public Shadows Property DockPadding As DockStyle
-        Public ReadOnly Property Border As Border
 
         Public Property Checked As Boolean
             Get
@@ -32,11 +24,6 @@ Namespace mmvLibrary.Windows.Forms
         Protected Overrides Sub OnClick(ByVal e As EventArgs)
             If Enabled Then Checked = Not Checked
             MyBase.OnClick(e)
-        End Sub
-
-        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-            Invalidate()
-            MyBase.OnTextChanged(e)
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)

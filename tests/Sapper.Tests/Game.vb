@@ -113,6 +113,16 @@ Public Module Board
         Return Enumerable.Range(0, xs.Length).Select(Function(i) New Point(xs(i), ys(i))).ToList()
     End Function
 
+    ' Left-clicks every neighbour of the cell that has no mine.
+    Public Sub OpenAround(ByVal form As Sapper.Sapper, ByVal cell As Point)
+        Dim m = Mines(form)
+        For x = Math.Max(0, cell.X - 1) To Math.Min(16, cell.X + 1)
+            For y = Math.Max(0, cell.Y - 1) To Math.Min(20, cell.Y + 1)
+                If m(x, y) < 10 Then ClickCell(form, x, y)
+            Next
+        Next
+    End Sub
+
     ' True when every neighbour of the cell is a mine or opened.
     Public Function Surrounded(ByVal form As Sapper.Sapper, ByVal cell As Point) As Boolean
         Dim m = Mines(form), g = Shown(form)

@@ -70,12 +70,7 @@ Public Class PlayTests
         DismissSplash(form)
         ' A mine whose neighbours are all opened counts as found.
         Dim lone = MineCells(form)(0)
-        Dim mm = Mines(form)
-        For x = Math.Max(0, lone.X - 1) To Math.Min(16, lone.X + 1)
-            For y = Math.Max(0, lone.Y - 1) To Math.Min(20, lone.Y + 1)
-                If mm(x, y) < 10 Then ClickCell(form, x, y)
-            Next
-        Next
+        OpenAround(form, lone)
         Dim found = MineCells(form).Where(Function(p) Surrounded(form, p)).Count()
         Assert.True(found > 0)
         Assert.Equal(Format(20 - found, "000") & " \ 020", Ctl(Of Label)(form, "Label4").Text)

@@ -47,12 +47,7 @@ Public Class RoundTests
         Press(Ctl(Of Control)(form, "Button6"), "OnClick")
         DismissSplash(form)
         timer = New Point(CInt(Field(form, "SavePosXMineWithTimer")), CInt(Field(form, "SavePosYMineWithTimer")))
-        Dim mm = Mines(form)
-        For x = Math.Max(0, timer.X - 1) To Math.Min(16, timer.X + 1)
-            For y = Math.Max(0, timer.Y - 1) To Math.Min(20, timer.Y + 1)
-                If mm(x, y) < 10 Then ClickCell(form, x, y)
-            Next
-        Next
+        OpenAround(form, timer)
         Assert.Equal(Color.LightGreen, Ctl(Of Label)(form, "Label6").BackColor)
         Finish(form)
     End Sub
@@ -72,12 +67,7 @@ Public Class RoundTests
         Dim mine = MineCells(form)(0)
         Tick(form, 9 * 5 + 1)
         Assert.Equal("095.9", label7.Text)
-        Dim mm = Mines(form)
-        For x = Math.Max(0, mine.X - 1) To Math.Min(16, mine.X + 1)
-            For y = Math.Max(0, mine.Y - 1) To Math.Min(20, mine.Y + 1)
-                If mm(x, y) < 10 Then ClickCell(form, x, y)
-            Next
-        Next
+        OpenAround(form, mine)
         Tick(form, 1)
         Assert.StartsWith("100.", label7.Text)
         Tick(form, 9 * 5)
