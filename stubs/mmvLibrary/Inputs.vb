@@ -61,6 +61,8 @@ Namespace mmvLibrary.Windows.Forms
             AddHandler UpButton.Click, Sub() Stepped(1)
             AddHandler DownButton.Click, Sub() Stepped(-1)
             AddHandler Box.KeyDown, AddressOf Box_KeyDown
+            AddHandler Box.KeyPress, Sub(sender, e) e.Handled = Not Char.IsDigit(e.KeyChar) AndAlso Not Char.IsControl(e.KeyChar)
+            AddHandler Box.KeyUp, Sub() If Val(Box.Text) > Max Then Stepped(0)
             AddHandler Box.Leave, Sub() Stepped(0)
         End Sub
 
