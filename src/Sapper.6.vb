@@ -70,15 +70,15 @@ Partial Public Class Sapper
                 For i = ListView1.Items.Count - 1 To 0 Step -1
                     If GetCodeByHardLevelName(ListView1.Items(i).SubItems(2).Text) = k + 1 Then
                         Tmp = CDate(ListView1.Items(i).SubItems(1).Text)
-                        ' 863990000000 ticks is 86,399 seconds, i.e. 23:59:59. It is reset for
-                        ' every row, so each row of level k+1 is compared with that ceiling.
-                        arrTmp(k) = New DateTime(863990000000)
+                        ' 863990000000 ticks is 86,399 seconds, i.e. 23:59:59. It is set at the
+                        ' first row of level k+1; later rows are compared with the fastest so far.
+                        If arrRefPosInTable(k) = 0 Then arrTmp(k) = New DateTime(863990000000)
                         If Tmp <= arrTmp(k) Then
                             arrTmp(k) = Tmp
                             ' Positions are stored 1-based, so 0 means no row of this level was
                             ' found.
                             arrRefPosInTable(k) = CByte(i + 1)
-                        Else
+                        ElseIf Tmp > New DateTime(863990000000) Then
                             ' A row for this level later than 23:59:59 leaves HS unchanged and
                             ' also skips the Label5 check below.
                             Exit Sub

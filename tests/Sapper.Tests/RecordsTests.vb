@@ -50,6 +50,13 @@ Public Class RecordsTests
     End Sub
 
     <Fact>
+    Public Sub BestTimeIsTheFastestRowOfItsLevelWhereverItStands()
+        Dim form = Start(records:=RecordsData(TimeSpan.Zero, {"Cy", "00:00:09", 1, 0, -1}, {"Bob", "00:00:03", 1, 0, -1}, {"Dan", "00:00:07", 1, 0, -1}))
+        Assert.Equal("00:00:03#2", BestTimes(form)(0))
+        Finish(form)
+    End Sub
+
+    <Fact>
     Public Sub FullTableDropsItsLastRowForABetterTime()
         Dim full = Enumerable.Range(1, 22).Select(Function(i) New Object() {"P" & i, "00:01:" & Format(i, "00"), 1, 0, -1}).ToArray()
         Dim form = Start(records:=RecordsData(TimeSpan.Zero, full))
