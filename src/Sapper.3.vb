@@ -262,8 +262,11 @@ Partial Public Class Sapper
                             SavePosX = PosX
                             SavePosY = PosY
                         End If
-                        panel0.DrawRectangle(New Pen(DirectCast(Properties1.Items(5).Value, Color), 2), PosX * 17 + 39 + 1, PosY * 17 + 61 + 1 + 1, 16, 16)
+                        Dim FramePen As New Pen(DirectCast(Properties1.Items(5).Value, Color), 2)
+                        panel0.DrawRectangle(FramePen, PosX * 17 + 39 + 1, PosY * 17 + 61 + 1 + 1, 16, 16)
+                        FramePen.Dispose()
                     End If
+                    panel0.Dispose()
                 End If
 
                 If Me.CheckCurXY() OrElse GameBlocked Then

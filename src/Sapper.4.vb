@@ -44,7 +44,9 @@ Partial Public Class Sapper
                 G.DrawImage(Me.BackgroundImage, Rect2, Rect2, GraphicsUnit.Pixel)
             End If
             'нарисуем и сетку 17й строкой
-            G.DrawRectangle(New Pen(CType(Properties1.Items.Item(6).Value, Color)), XX - 1, YY - 1, 17, 17)
+            Dim GridPen As New Pen(CType(Properties1.Items.Item(6).Value, Color))
+            G.DrawRectangle(GridPen, XX - 1, YY - 1, 17, 17)
+            GridPen.Dispose()
             ' The cell of the last exploded mine is filled red, except when the game ended by
             ' time.
             If X = SavePosX AndAlso Y = SavePosY Then
@@ -74,7 +76,9 @@ Partial Public Class Sapper
                         cDigit = Color.Blue
                     End If
 
-                    G.DrawString(gMatrix(X, Y).ToString, New Font("Arial", 10, FontStyle.Bold), New SolidBrush(cDigit), XX + 2, YY)
+                    Dim DigitFont As New Font("Arial", 10, FontStyle.Bold), DigitBrush As New SolidBrush(cDigit)
+                    G.DrawString(gMatrix(X, Y).ToString, DigitFont, DigitBrush, XX + 2, YY)
+                    DigitFont.Dispose() : DigitBrush.Dispose()
                 Case 10 'флаг мина
                     G.DrawImage(ImageList.Images.Item(0), XX, YY)
                 Case 11 'флажок без мины
@@ -166,7 +170,7 @@ Partial Public Class Sapper
                         gMatrix(X, Y) = 0 'Set constant 0
                         If mMatrix(X, Y) = 0 Then
                             gMatrix(X, Y) = mMatrix(X, Y)
-                            RedrawMatrix(Me.CreateGraphics, X, Y, True) 'sinc
+                            RedrawMatrix(mXB, X, Y, True) 'sinc
                             'проверяем, если первая проверка успешна, начинаем всесторонний поиск
                             For l = 0 To 2   'всего 3 прохода по полю
                                 ' This is a flood reveal without recursion. A closed cell (code
@@ -553,6 +557,7 @@ Partial Public Class Sapper
         CreateHiScoresTable()
 
 
+        Dim G As Graphics = Me.CreateGraphics
         For Y As Integer = 0 To 20
             For X As Integer = 0 To 16
 
@@ -565,9 +570,10 @@ Partial Public Class Sapper
                     gMatrix(X, Y) = mMatrix(X, Y)
                 End If
 
-                RedrawMatrix(Me.CreateGraphics, X, Y, True)  'sinc
+                RedrawMatrix(G, X, Y, True)  'sinc
             Next X
         Next Y
+        G.Dispose()
 
         Label4.BackColor = Color.LightGreen
 

@@ -201,7 +201,8 @@ Partial Public Class Sapper
         Me.Cursor = Cursors.Arrow
         With PauseAnimation
             ' The Graphics is bound to the form surface, so the animation draws directly on the
-            ' window.
+            ' window. The previous pause's Graphics is released first.
+            If .Graphics IsNot Nothing Then .Graphics.Dispose()
             .Graphics = Me.CreateGraphics()
             .RND = New System.Random(Now.Second)
             Dim GPath As New GraphicsPath
@@ -220,6 +221,7 @@ Partial Public Class Sapper
             ' Intersecting with the text path limits the animation drawing to the letters of the
             ' pause word.
             .Graphics.SetClip(GPath, CombineMode.Intersect)
+            GPath.Dispose()
             .AnimationTimer.Enabled = True
         End With
     End Sub

@@ -108,6 +108,7 @@ Partial Public Class Sapper
         ' The border follows the clip rectangle, so a partial repaint outlines only the
         ' invalidated area, shifted up and left by one pixel.
         e.Graphics.DrawRectangle(whitePen, e.ClipRectangle.Left - 1, e.ClipRectangle.Top - 1, e.ClipRectangle.Width, e.ClipRectangle.Height)
+        whitePen.Dispose()
     End Sub
 
     ''' <summary>
@@ -154,8 +155,8 @@ Partial Public Class Sapper
         ListOfPoint(2) = New Point(5, btn.Height - 5)
 
         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-        If Not (btn.DefaultValue) Then e.Graphics.FillPolygon(New SolidBrush(Color.Red), ListOfPoint)
-        e.Graphics.DrawPolygon(New Pen(Color.Gray), ListOfPoint)
+        If Not (btn.DefaultValue) Then e.Graphics.FillPolygon(Brushes.Red, ListOfPoint)
+        e.Graphics.DrawPolygon(Pens.Gray, ListOfPoint)
 
         e.ChangeForeColor = True
     End Sub
