@@ -116,10 +116,13 @@ Partial Public Class Sapper
             .EndUpdate()
         End With
 
+        ' Columns 2 and 3 of the records table store the level and type by their displayed names,
+        ' and GetCodeByHardLevelName compares them with the button texts set here, so the rows
+        ' are renamed with the buttons below.
+        Dim OldNames() As String = {Button2.Text, Button3.Text, Button4.Text, Button5.Text, Button1.Text, Button8.Text, Button9.Text}
+
         'Properties.bmp
         Button2.Text = Res.GetString("1", "GLOBAL_STRINGS")
-        ' Column 2 of the records table stores the level by its displayed name, and
-        ' GetCodeByHardLevelName compares it with the Button2 to Button4 texts set here.
         Button3.Text = Res.GetString("2")
         Button4.Text = Res.GetString("3")
         Button5.Text = Res.GetString("4")
@@ -142,6 +145,13 @@ Partial Public Class Sapper
         Button8.Text = Res.GetString("23")
         Button9.Text = Res.GetString("22")
         Label3.Text = Res.GetString("27")
+        Dim NewNames() As String = {Button2.Text, Button3.Text, Button4.Text, Button5.Text, Button1.Text, Button8.Text, Button9.Text}
+        For Each Row As ListViewItem In ListView1.Items
+            For k As Integer = 2 To 3
+                i = Array.IndexOf(OldNames, Row.SubItems(k).Text)
+                If i >= 0 Then Row.SubItems(k).Text = NewNames(i)
+            Next
+        Next
 
         'statistic Constants
         Lang.p4GameType = Res.GetString("10")

@@ -43,7 +43,7 @@ Public Class PropertiesTests
     End Sub
 
     <Fact>
-    Public Sub LanguageSwitchesDuringPauseAndRowsTakeNewColours()
+    Public Sub LanguageSwitchesDuringPauseAndRowsTakeNewColoursAndNames()
         Dim form = Start()
         DismissSplash(form)
         Run(Ctl(Of Label)(form, "Label4"), "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
@@ -55,6 +55,11 @@ Public Class PropertiesTests
         form = Start(records:={1, 2, 0, 0, 0, 65, 0, 0, 0, 9, 1, 0, 255, 255, 255, 255, 0, 0, 0, 0})
         Editor(Of Label)(form, 9).BackColor = Color.Yellow
         Assert.Equal(Color.Yellow, Ctl(Of ListView)(form, "ListView1").Items(0).BackColor)
+        Editor(Of ComboBox)(form, 0).SelectedIndex = 1
+        Finish(form)
+        form = Start(kept:=True)
+        Dim row = Ctl(Of ListView)(form, "ListView1").Items(0)
+        Assert.Equal({Ctl(Of Control)(form, "Button2").Text, Ctl(Of Control)(form, "Button1").Text}, {row.SubItems(2).Text, row.SubItems(3).Text})
         Finish(form)
     End Sub
 
