@@ -59,22 +59,22 @@ Partial Public Class Sapper
         Dim i As Integer
         Dim k As Integer
         Dim Tmp As DateTime
-        Dim arrTmp() As DateTime
+        Dim arrTime() As DateTime
         Dim arrRefPosInTable() As Byte
         ' Slots 0 to 2 hold levels 1 to 3 as returned by GetCodeByHardLevelName. Rows are scanned
         ' from the bottom up.
         If ListView1.Items.Count > 0 Then
             ReDim arrRefPosInTable(3)
-            ReDim arrTmp(3)
+            ReDim arrTime(3)
             For k = 0 To 2
                 For i = ListView1.Items.Count - 1 To 0 Step -1
                     If GetCodeByHardLevelName(ListView1.Items(i).SubItems(2).Text) = k + 1 Then
                         Tmp = CDate(ListView1.Items(i).SubItems(1).Text)
                         ' 863990000000 ticks is 86,399 seconds, i.e. 23:59:59. It is set at the
                         ' first row of level k+1; later rows are compared with the fastest so far.
-                        If arrRefPosInTable(k) = 0 Then arrTmp(k) = New DateTime(863990000000)
-                        If Tmp <= arrTmp(k) Then
-                            arrTmp(k) = Tmp
+                        If arrRefPosInTable(k) = 0 Then arrTime(k) = New DateTime(863990000000)
+                        If Tmp <= arrTime(k) Then
+                            arrTime(k) = Tmp
                             ' Positions are stored 1-based, so 0 means no row of this level was
                             ' found.
                             arrRefPosInTable(k) = CByte(i + 1)
@@ -88,8 +88,8 @@ Partial Public Class Sapper
             Next k
             ' Slot 3 is not built from the list. It keeps the previous time for the level whose
             ' name is Button5.Text, so HS.Time must already hold at least four entries.
-            arrTmp(3) = HS.Time(3)
-            HS.Time = arrTmp
+            arrTime(3) = HS.Time(3)
+            HS.Time = arrTime
             HS.RefPosInTable = arrRefPosInTable
         End If
         ' This applies only when the current level is code 0, the level named by Button5. Label5

@@ -12,7 +12,7 @@ Partial Public Class Sapper
 
     Private Sub LanguageSet()
         Dim i As Integer
-        Dim GamePrevTime() As String
+        Dim PropertiesStrings() As String
         Dim BackColorPrefix As String
 
         'load languages file list
@@ -22,23 +22,23 @@ Partial Public Class Sapper
             .Seargh()
         End With
 
-        ReDim GamePrevTime(7)
+        ReDim PropertiesStrings(7)
         ' The language setting is an index into the list found by Seargh, with 0 as the default,
         ' so the search must run first.
         i = XMLres.GetValue(Properties_Namespace, "Language", 0)
         Res.LinkResourceFile = Res.GetAllLanguageNames(i)
 
          'set Properties labels
-        GamePrevTime(0) = Res.GetString("1", "PROPERTIES_STRINGS")
+        PropertiesStrings(0) = Res.GetString("1", "PROPERTIES_STRINGS")
         ' These calls pass only a key and sit right after the call that names PROPERTIES_STRINGS;
         ' keep that grouping when moving lines. The same applies to the other section names below.
-        GamePrevTime(1) = Res.GetString("2")
-        GamePrevTime(2) = Res.GetString("3")
-        GamePrevTime(3) = Res.GetString("4")
-        GamePrevTime(4) = Res.GetString("5")
-        GamePrevTime(5) = Res.GetString("6")
-        GamePrevTime(6) = Res.GetString("7")
-        GamePrevTime(7) = Res.GetString("8")
+        PropertiesStrings(1) = Res.GetString("2")
+        PropertiesStrings(2) = Res.GetString("3")
+        PropertiesStrings(3) = Res.GetString("4")
+        PropertiesStrings(4) = Res.GetString("5")
+        PropertiesStrings(5) = Res.GetString("6")
+        PropertiesStrings(6) = Res.GetString("7")
+        PropertiesStrings(7) = Res.GetString("8")
         BackColorPrefix = Res.GetString("18")
 
         With Properties1
@@ -112,7 +112,7 @@ Partial Public Class Sapper
                                         XMLres.GetValue(Properties_Namespace, "VolumeSound", 80), 0, 100, 80)
             .Items.Add(Res.GetString("31"), _
                                         XMLres.GetValue(Properties_Namespace, "UseSound", True), True)
-            .LanguageStrings = GamePrevTime
+            .LanguageStrings = PropertiesStrings
             .EndUpdate()
         End With
 
@@ -251,7 +251,7 @@ Partial Public Class Sapper
 
     Private Sub Properties1_ChangeValue(ByVal sender As Object, ByVal e As PropertiesButtonEvent) Handles Properties1.ChangeValue
 
-        Dim i As ListViewItem
+        Dim Row As ListViewItem
 
 
         Select Case e.Index
@@ -281,10 +281,10 @@ Partial Public Class Sapper
             Case 7 : ListView1.BackColor = e.SelectedItem.Value
             Case 9, 10, 11
                 'After transition from natural to an unnatural color (brightness) ListViewItem will be unavailable
-                For Each i In ListView1.Items
+                For Each Row In ListView1.Items
                     ' Row colours follow the level found from the column 2 text; a name that
                     ' matches no level gives code 0.
-                    i.BackColor = GetBackcolorItemByTableRecords(GetCodeByHardLevelName(i.SubItems(2).Text))
+                    Row.BackColor = GetBackcolorItemByTableRecords(GetCodeByHardLevelName(Row.SubItems(2).Text))
                 Next
             Case 12 : ListView1.ForeColor = e.SelectedItem.Value
             Case 13 : Properties1.BackColor = e.SelectedItem.Value
@@ -436,13 +436,13 @@ Partial Public Class Sapper
 
     'Работа с архивом рекордов в табличке
     Private Sub TableRecordsFileOptions(ByVal TableRecordsFileOptionsEnum As Byte)
-        Dim tmp, GetINT32 As Integer
-        Dim d As New System.Text.UnicodeEncoding
+        Dim i, TimerSeconds As Integer
+        Dim Unicode As New System.Text.UnicodeEncoding
         Dim ArrByteBuffer() As Byte
-        Dim tmp1 As ListViewItem
+        Dim Row As ListViewItem
         Dim marker As FileInfo
         Dim strTime As String
-        Dim GetByte, tmp_hard_level As Byte
+        Dim RowsInFile, Code As Byte
 
         Dim CountItemInTableRecords As Integer = ListView1.Items.Count
 
@@ -464,35 +464,35 @@ Partial Public Class Sapper
                     Button2.Enabled = True
 
                     Dim BWReader As New BinaryReader(StmReadWrite)
-                    GetByte = BWReader.ReadByte
-                    If GetByte > 0 Then
-                        For tmp = 0 To GetByte - 1
+                    RowsInFile = BWReader.ReadByte
+                    If RowsInFile > 0 Then
+                        For i = 0 To RowsInFile - 1
                             ' The length prefix counts bytes, not characters; UnicodeEncoding uses
                             ' two bytes per character, so "Ann" is stored as 6 followed by 6
                             ' bytes.
                             ArrByteBuffer = BWReader.ReadBytes(BWReader.ReadInt32)
-                            tmp1 = ListView1.Items.Add(d.GetString(ArrByteBuffer))
-                            tmp1.Font = New Font("Arial", 8)
+                            Row = ListView1.Items.Add(Unicode.GetString(ArrByteBuffer))
+                            Row.Font = New Font("Arial", 8)
                             ' Each part is padded to two digits, e.g. 1, 5, 9 gives "01:05:09", so
                             ' the save path can cut it at fixed positions 1-2, 4-5 and 7-8.
                             strTime = Format(BWReader.ReadByte, "00") & ":" & Format(BWReader.ReadByte, "00") & ":" & Format(BWReader.ReadByte, "00")
-                            tmp1.SubItems.Add(strTime)
-                            tmp_hard_level = BWReader.ReadByte   'It is necessary to colour item in ListView1.Items
-                            tmp1.SubItems.Add(GetNameByHardLevelCode(tmp_hard_level))
-                            tmp1.BackColor = GetBackcolorItemByTableRecords(tmp_hard_level)
-                            tmp1.SubItems.Add(GetTypeNameByCode(BWReader.ReadByte))
-                            GetINT32 = BWReader.ReadInt32
-                            If GetINT32 = -1 Then
+                            Row.SubItems.Add(strTime)
+                            Code = BWReader.ReadByte   'It is necessary to colour item in ListView1.Items
+                            Row.SubItems.Add(GetNameByHardLevelCode(Code))
+                            Row.BackColor = GetBackcolorItemByTableRecords(Code)
+                            Row.SubItems.Add(GetTypeNameByCode(BWReader.ReadByte))
+                            TimerSeconds = BWReader.ReadInt32
+                            If TimerSeconds = -1 Then
                                 strTime = "---.-"
                                 ' A -1 click value is still followed by its tenth byte; reading it
                                 ' keeps the following rows aligned.
-                                tmp_hard_level = BWReader.ReadByte  'To skip a byte
+                                Code = BWReader.ReadByte  'To skip a byte
                             Else
                                 ' Values 42 and 7 give "042.7"; the save path writes the first
                                 ' three characters as the Int32 and the last one as the byte.
-                                strTime = Format(GetINT32, "000") & "." & BWReader.ReadByte
+                                strTime = Format(TimerSeconds, "000") & "." & BWReader.ReadByte
                             End If
-                            tmp1.SubItems.Add(strTime)
+                            Row.SubItems.Add(strTime)
                         Next
 
                         ' The time is added onto whatever HS.Time(3) already holds, and it is read
@@ -515,27 +515,27 @@ Partial Public Class Sapper
                     BWWrite.Write(CByte(CountItemInTableRecords))
 
                     If CountItemInTableRecords > 0 Then
-                        For Each tmp1 In ListView1.Items
-                            ArrByteBuffer = d.GetBytes(tmp1.SubItems(0).Text)	'Name of player
+                        For Each Row In ListView1.Items
+                            ArrByteBuffer = Unicode.GetBytes(Row.SubItems(0).Text)	'Name of player
                             BWWrite.Write(ArrByteBuffer.Length)
                             BWWrite.Write(ArrByteBuffer)
-                            strTime = tmp1.SubItems(1).Text     'GamePrevTime of passage
+                            strTime = Row.SubItems(1).Text     'Time of passage
                             BWWrite.Write(CByte(Strings.Left(strTime, 2)))
                             BWWrite.Write(CByte(Mid(strTime, 4, 2)))
                             BWWrite.Write(CByte(Strings.Right(strTime, 2)))
 
                             ' GetCodeByHardLevelName returns a Byte, so exactly one byte is
                             ' written, matching the ReadByte on load; an unmatched name writes 0.
-                            BWWrite.Write(GetCodeByHardLevelName(tmp1.SubItems(2).Text))    'hardlevel
-                            Select Case tmp1.SubItems(3).Text   'GameType
+                            BWWrite.Write(GetCodeByHardLevelName(Row.SubItems(2).Text))    'hardlevel
+                            Select Case Row.SubItems(3).Text   'GameType
                                 ' Any type text that matches neither code 0 nor code 1 is saved as
                                 ' type 2.
-                                Case GetTypeNameByCode(0) : tmp_hard_level = 0
-                                Case GetTypeNameByCode(1) : tmp_hard_level = 1
-                                Case Else : tmp_hard_level = 2
+                                Case GetTypeNameByCode(0) : Code = 0
+                                Case GetTypeNameByCode(1) : Code = 1
+                                Case Else : Code = 2
                             End Select
-                            BWWrite.Write(tmp_hard_level)
-                            strTime = tmp1.SubItems(4).Text     'Click
+                            BWWrite.Write(Code)
+                            strTime = Row.SubItems(4).Text     'Click
                             If strTime = "---.-" Then
                                 BWWrite.Write(CInt(-1))
                                 BWWrite.Write(CByte(0))     'To preserve the structure of the file

@@ -124,7 +124,7 @@ Partial Public Class Sapper
         'игра заблокирована - ничего не делаем
         If GameBlocked Then Exit Sub
 
-        Dim mXB As Graphics = Me.CreateGraphics  'поверхность для рисования
+        Dim G As Graphics = Me.CreateGraphics  'поверхность для рисования
 
         Dim X As Integer = GetCurXY.X
         Dim Y As Integer = GetCurXY.Y
@@ -170,7 +170,7 @@ Partial Public Class Sapper
                         gMatrix(X, Y) = 0 'Set constant 0
                         If mMatrix(X, Y) = 0 Then
                             gMatrix(X, Y) = mMatrix(X, Y)
-                            RedrawMatrix(mXB, X, Y, True) 'sinc
+                            RedrawMatrix(G, X, Y, True) 'sinc
                             'проверяем, если первая проверка успешна, начинаем всесторонний поиск
                             For l = 0 To 2   'всего 3 прохода по полю
                                 ' This is a flood reveal without recursion. A closed cell (code
@@ -196,7 +196,7 @@ Partial Public Class Sapper
                                                gMatrix(j, i) = 12 Then
                                                 'вскрываем
                                                 gMatrix(j, i) = mMatrix(j, i)
-                                                RedrawMatrix(mXB, j, i, True)
+                                                RedrawMatrix(G, j, i, True)
                                             End If
                                         End If
                                     Next j   'X
@@ -217,7 +217,7 @@ Partial Public Class Sapper
                                                gMatrix(j, i) = 12 Then
                                                 'вскрываем
                                                 gMatrix(j, i) = mMatrix(j, i)
-                                                RedrawMatrix(mXB, j, i, True)
+                                                RedrawMatrix(G, j, i, True)
                                             End If
                                         End If
                                     Next j   'X
@@ -278,7 +278,7 @@ Partial Public Class Sapper
                     '-----------------------------------------------------------------------------------------------------
 
                     gMatrix(X, Y) = mMatrix(X, Y)
-                    RedrawMatrix(mXB, X, Y, True) 'sinc
+                    RedrawMatrix(G, X, Y, True) 'sinc
                 End If
 
             End If
@@ -318,7 +318,7 @@ Partial Public Class Sapper
             gMatrix(X, Y) += 1
             If gMatrix(X, Y) > Question Then gMatrix(X, Y) = 12
 
-            RedrawMatrix(mXB, X, Y, True)
+            RedrawMatrix(G, X, Y, True)
             Sound.Play("SetFlagOrLabel", 70)
         End If
 

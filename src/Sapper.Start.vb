@@ -241,7 +241,7 @@ Partial Public Class Sapper
                 Me.Cursor = Cursors.Arrow
             Else
                 If Not GameBlocked AndAlso Not GamePause AndAlso CBool(Properties1.Items(4).Value) Then
-                    Dim panel0 As Graphics = Me.CreateGraphics
+                    Dim G As Graphics = Me.CreateGraphics
                     Dim CursorX As Integer = Control.MousePosition.X - Me.Left
                     Dim CursorY As Integer = Control.MousePosition.Y - Me.Top
 
@@ -258,15 +258,15 @@ Partial Public Class Sapper
                         If SavePosX <> PosX OrElse SavePosY <> PosY Then
                             ' Repaints the previously framed cell to erase its frame; this
                             ' must run before SavePosX and SavePosY take the new cell.
-                            RedrawMatrix(panel0, SavePosX, SavePosY, True)
+                            RedrawMatrix(G, SavePosX, SavePosY, True)
                             SavePosX = PosX
                             SavePosY = PosY
                         End If
                         Dim FramePen As New Pen(DirectCast(Properties1.Items(5).Value, Color), 2)
-                        panel0.DrawRectangle(FramePen, PosX * 17 + 39 + 1, PosY * 17 + 61 + 1 + 1, 16, 16)
+                        G.DrawRectangle(FramePen, PosX * 17 + 39 + 1, PosY * 17 + 61 + 1 + 1, 16, 16)
                         FramePen.Dispose()
                     End If
-                    panel0.Dispose()
+                    G.Dispose()
                 End If
 
                 If Me.CheckCurXY() OrElse GameBlocked Then
@@ -445,7 +445,7 @@ Partial Public Class Sapper
             Dim c As Integer
             Dim Index As Integer
             Dim HSColor As Color
-            Dim BackColor As Color
+            Dim ReferColor As Color
             Dim Refer As String
 
             ' c takes 52, 75, 98 and 121, so four rows are drawn for Index 0 to 3, matching
@@ -455,10 +455,10 @@ Partial Public Class Sapper
                 ' A time of 00:00:00 means the slot holds no record and is drawn in gray.
                 If HS.Time(Index).Second = 0 AndAlso HS.Time(Index).Minute = 0 AndAlso HS.Time(Index).Hour = 0 Then
                     HSColor = Color.Gray
-                    BackColor = Color.Gray
+                    ReferColor = Color.Gray
                 Else
                     HSColor = Color.Green
-                    BackColor = Color.Blue
+                    ReferColor = Color.Blue
                 End If
 
                 e.Graphics.DrawString(Format(HS.Time(Index), "HH:mm:ss"), New Font("Arial", 12.0!, FontStyle.Bold), New SolidBrush(HSColor), 57, c)
@@ -467,7 +467,7 @@ Partial Public Class Sapper
                 Else
                     Refer = "---"
                 End If
-                e.Graphics.DrawString(Refer, New Font("Arial", 12.0!, FontStyle.Bold), New SolidBrush(BackColor), 28, c)
+                e.Graphics.DrawString(Refer, New Font("Arial", 12.0!, FontStyle.Bold), New SolidBrush(ReferColor), 28, c)
                 Index += 1
             Next
         End If
@@ -523,7 +523,7 @@ Partial Public Class Sapper
             NG.HardLevel = 0
         End If
 
-        Dim X As Byte
+        Dim MinesAround As Byte
         Dim a As Integer, b As Integer, j As Integer, k As Integer
         Dim c As Integer, l As Integer, m As Integer
         Dim MineNumber As Integer
@@ -582,17 +582,17 @@ Partial Public Class Sapper
                     If j >= 0 And j < 17 And k >= 0 And k < 21 Then
 
                         If mMatrix(j, k) < 10 Then
-                            X = 0
+                            MinesAround = 0
                             For l = j - 1 To j + 1
                                 For m = k - 1 To k + 1
                                     If l >= 0 And l < 17 And m >= 0 And m < 21 Then
-                                        If (mMatrix(l, m)) > 9 Then X += CByte(1)
+                                        If (mMatrix(l, m)) > 9 Then MinesAround += CByte(1)
                                     End If
                                 Next
                             Next
-                            If X = 0 Then
+                            If MinesAround = 0 Then
                                 mMatrix(j, k) = 0
-                            Else : mMatrix(j, k) = CByte(X)
+                            Else : mMatrix(j, k) = CByte(MinesAround)
                             End If
                         End If
                     End If
