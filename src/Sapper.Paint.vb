@@ -97,14 +97,14 @@ Partial Public Class Sapper
         ' record, and an empty slot takes any time.
         If Button5.Text = GetNameByHardLevelCode(NG.HardLevel) Then
             Tmp = CDate(Label5.Text)
-            If Tmp <> Nothing AndAlso (HS.Time(3) = Nothing OrElse Tmp <= CDate(HS.Time(3))) Then
+            If Tmp <> Nothing AndAlso (HS.Time(3) = Nothing OrElse Tmp <= HS.Time(3)) Then
                 HS.Time(3) = Tmp
             End If
         End If
     End Sub
 
     Private Sub Button2_3_4_5_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Button2.Paint, Button3.Paint, Button4.Paint, Button5.Paint
-        Dim whitePen As New Pen(Color.FromArgb(255, 255, 255, 255))
+        Dim whitePen As New Pen(Color.White)
         ' The border follows the clip rectangle, so a partial repaint outlines only the
         ' invalidated area, shifted up and left by one pixel.
         e.Graphics.DrawRectangle(whitePen, e.ClipRectangle.Left - 1, e.ClipRectangle.Top - 1, e.ClipRectangle.Width, e.ClipRectangle.Height)
@@ -237,7 +237,7 @@ Partial Public Class Sapper
             ' SavePosX 2 gives x = 74. Items 4 and 5 must hold a Boolean and a Color, or the casts
             ' fail.
             If GlobalTimeIsUp = False Then e.Graphics.DrawRectangle(New Pen(CType(Properties1.Items(5).Value, Color), 2.0!), _
-                                                                    (SavePosX * (19 - 2)) + 40, (SavePosY * (19 - 2)) + 63, 16, 16)
+                                                                    SavePosX * 17 + 40, SavePosY * 17 + 63, 16, 16)
         End If
 
     End Sub

@@ -49,7 +49,7 @@ Partial Public Class Sapper
             .Items.Clear()
             .Items.Add(Res.GetString("5"), i, Res.GetAllLanguageNames, 0)
             .Items.Add(Res.GetString("9"), _
-                       Convert.ToBoolean(XMLres.GetValue(Properties_Namespace, "UseQZ", True)), True)
+                       XMLres.GetValue(Properties_Namespace, "UseQZ", True), True)
             .Items.Add(Res.GetString("11"), _
                        XMLres.GetValue(Properties_Namespace, "ColoredNumerials", True), True)
             .Items.Add(Res.GetString("13"), _
@@ -204,8 +204,6 @@ Partial Public Class Sapper
     End Sub
 
     Private Sub PutPlayOnPause()
-        Dim rnd1 As Integer
-
         GamePause = True
         Timer1.Enabled = False
         Me.Cursor = Cursors.Arrow
@@ -222,8 +220,7 @@ Partial Public Class Sapper
                            50, New RectangleF(38, 190, 292, 102), strFormat)
             End With
             ' Next(3) yields 0, 1 or 2, so one of the three cases always sets the image.
-            rnd1 = .RND.Next(3)
-            Select Case rnd1
+            Select Case .RND.Next(3)
                 Case 0 : .Image = ImageButton4.Image
                 Case 1 : .Image = ImageButton5.Image
                 Case 2 : .Image = ImageButton6.Image

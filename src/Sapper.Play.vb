@@ -51,7 +51,7 @@ Partial Public Class Sapper
             ' time.
             If X = SavePosX AndAlso Y = SavePosY Then
                 If GameOver AndAlso Not GlobalTimeIsUp Then
-                    G.FillRectangle(New SolidBrush(Color.Red), CInt(SavePosX * 17 + 39), CInt(SavePosY * 17 + 62), 17, 17)
+                    G.FillRectangle(New SolidBrush(Color.Red), SavePosX * 17 + 39, SavePosY * 17 + 62, 17, 17)
                 End If
             End If
 
@@ -398,8 +398,8 @@ Partial Public Class Sapper
         ' Offsets 39 and 62 are one pixel less than the drawing origin, matching the grid line
         ' drawn at XX - 1. Example: a pointer 100 pixels right of the form's left edge gives (100
         ' - 39) \ 17 = 3. The result is valid only after CheckCurXY accepts the position.
-        Dim X As Integer = Int((MousePosition.X - Me.Left - 39) \ 17)
-        Dim Y As Integer = Int((MousePosition.Y - Me.Top - 62) \ 17)
+        Dim X As Integer = (MousePosition.X - Me.Left - 39) \ 17
+        Dim Y As Integer = (MousePosition.Y - Me.Top - 62) \ 17
         GetCurXY = New Point(X, Y)
     End Function
     '-------------------------------------------------------------------------------------------------
@@ -413,8 +413,8 @@ Partial Public Class Sapper
         ' offset of -5 pixels gives -5 \ 17 = 0 in GetCurXY, but (-5 - 16) \ 17 = -1 here, so it
         ' is rejected. The accepted offsets are 0 to 287 horizontally and 0 to 355 vertically,
         ' which GetCurXY maps exactly to columns 0 to 16 and rows 0 to 20.
-        Dim X As Integer = Int((MousePosition.X - Me.Left - 39 - 16) \ 17)
-        Dim Y As Integer = Int((MousePosition.Y - Me.Top - 62 - 16) \ 17)
+        Dim X As Integer = (MousePosition.X - Me.Left - 39 - 16) \ 17
+        Dim Y As Integer = (MousePosition.Y - Me.Top - 62 - 16) \ 17
 
         ' True means the pointer is outside the 17 by 21 grid, and the caller must not index the
         ' matrices with it.
@@ -490,13 +490,13 @@ Partial Public Class Sapper
 
         Else
 
-            Time.Second += CByte(1)
+            Time.Second += 1
             If Time.Second > 59 Then
                 Time.Second = 0
-                Time.Minute += CByte(1)
+                Time.Minute += 1
                 If Time.Minute > 59 Then
                     Time.Minute = 0
-                    Time.Hour += CByte(1)
+                    Time.Hour += 1
                 End If
             End If
 

@@ -263,7 +263,7 @@ Partial Public Class Sapper
                             SavePosY = PosY
                         End If
                         Dim FramePen As New Pen(DirectCast(Properties1.Items(5).Value, Color), 2)
-                        G.DrawRectangle(FramePen, PosX * 17 + 39 + 1, PosY * 17 + 61 + 1 + 1, 16, 16)
+                        G.DrawRectangle(FramePen, PosX * 17 + 40, PosY * 17 + 63, 16, 16)
                         FramePen.Dispose()
                     End If
                     G.Dispose()
@@ -586,14 +586,11 @@ Partial Public Class Sapper
                             For l = j - 1 To j + 1
                                 For m = k - 1 To k + 1
                                     If l >= 0 And l < 17 And m >= 0 And m < 21 Then
-                                        If (mMatrix(l, m)) > 9 Then MinesAround += CByte(1)
+                                        If (mMatrix(l, m)) > 9 Then MinesAround += 1
                                     End If
                                 Next
                             Next
-                            If MinesAround = 0 Then
-                                mMatrix(j, k) = 0
-                            Else : mMatrix(j, k) = CByte(MinesAround)
-                            End If
+                            mMatrix(j, k) = MinesAround
                         End If
                     End If
                 Next
