@@ -388,9 +388,9 @@ Partial Public Class Sapper
         e.Graphics.DrawString(ResText, New Font("Arial", 12.0!, FontStyle.Bold), New SolidBrush(Color.DarkGreen), 20, 2)
 
         If sender Is Panel5 Then
-            Dim x As Rectangle
+            Dim NumberColumn As Rectangle
 
-            x = New Rectangle(3, 25, 19, 352)
+            NumberColumn = New Rectangle(3, 25, 19, 352)
             Dim Pen, lPen As Pen
             Dim FontBrush As SolidBrush
             Dim rec As RectangleF
@@ -404,9 +404,9 @@ Partial Public Class Sapper
             strFormat.Alignment = StringAlignment.Far
             strFormat.LineAlignment = StringAlignment.Center
 
-            e.Graphics.FillRectangle(New SolidBrush(ListView1.BackColor), x)
+            e.Graphics.FillRectangle(New SolidBrush(ListView1.BackColor), NumberColumn)
             ControlPaint.DrawButton(e.Graphics, 3, 25, 20, 18, ButtonState.Flat Or ButtonState.Inactive)
-            e.Graphics.DrawRectangle(Pen, x)
+            e.Graphics.DrawRectangle(Pen, NumberColumn)
 
             e.Graphics.DrawString("№", ListView1.Font, New SolidBrush(Color.Black), 6, 28)
             e.Graphics.DrawLine(lPen, 6, 43, 23, 43)
